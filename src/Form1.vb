@@ -125,15 +125,15 @@ Public Class Form1
 
     Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles Button1.Click
         ' Each exchange button replaces the text box contents rather than appending to them.
-        TextBox1.Text = Bitstamp("https://www.bitstamp.net/api/ticker/")
+        TextBox1.Text = Bitstamp(ConfigurationManager.AppSettings("Bitstamp"))
     End Sub
 
     Private Sub Button3_Click(sender As System.Object, e As System.EventArgs) Handles Button3.Click
-        TextBox1.Text = CampBX("http://www.campbx.com/api/xticker.php")
+        TextBox1.Text = CampBX(ConfigurationManager.AppSettings("CampBX"))
     End Sub
 
     Private Sub Button4_Click(sender As System.Object, e As System.EventArgs) Handles Button4.Click
-        TextBox1.Text = Intersango("https://intersango.com/api/ticker.php?currency_pair_id=2")
+        TextBox1.Text = Intersango(ConfigurationManager.AppSettings("Intersango"))
     End Sub
 
 End Class
