@@ -18,7 +18,8 @@ Public Class Form1Tests
         Using Listener As New HttpListener()
             Listener.Prefixes.Add(ListenerPrefix)
             Listener.Start()
-            Dim Reply As Task = Task.Run(
+            ' Not waited on: a click that sends no request must fail, not hang; End Using stops the listener.
+            Task.Run(
                 Sub()
                     Dim Context As HttpListenerContext = Listener.GetContext()
                     Dim Bytes As Byte() = Encoding.UTF8.GetBytes(Body)
@@ -32,7 +33,6 @@ Public Class Form1Tests
                 Return MainForm.TextBox1.Text.Split({Environment.NewLine}, StringSplitOptions.None)
             Finally
                 MainForm.Close()
-                Reply.Wait()
             End Try
         End Using
     End Function
