@@ -8,7 +8,7 @@ Public Class Form1
 
     ''' <summary>
     ''' Fetches the ticker at Address and returns it as multi-line display text headed by the source
-    ''' and the query time.
+    ''' and the query time, or, when the request fails, as the error message.
     ''' </summary>
     Private Function Bitstamp(ByVal Address As String) As String
 
@@ -21,14 +21,22 @@ Public Class Form1
         Dim JsonResponse As Object
         Dim SerializeObject As JavaScriptSerializer
         Dim TickerRequest As WebRequest = WebRequest.Create(Address)
+        Dim TickerResponse As WebResponse
         ' Blocks the UI thread until the exchange answers; a network failure or an error status
-        ' surfaces as a WebException.
-        Dim TickerResponse As WebResponse = TickerRequest.GetResponse()
+        ' is shown in place of the ticker.
+        Try
+            TickerResponse = TickerRequest.GetResponse()
+        Catch ex As WebException
+            Return ex.Message
+        End Try
 
         myStreamReader = New StreamReader(TickerResponse.GetResponseStream())
 
-        ReadString = myStreamReader.ReadToEnd()
-        myStreamReader.Close()
+        Try
+            ReadString = myStreamReader.ReadToEnd()
+        Finally
+            myStreamReader.Close()
+        End Try
 
         'Parse JSON
         SerializeObject = New JavaScriptSerializer()
@@ -61,12 +69,20 @@ Public Class Form1
         Dim JsonResponse As Object
         Dim SerializeObject As JavaScriptSerializer
         Dim TickerRequest As WebRequest = WebRequest.Create(Address)
-        Dim TickerResponse As WebResponse = TickerRequest.GetResponse()
+        Dim TickerResponse As WebResponse
+        Try
+            TickerResponse = TickerRequest.GetResponse()
+        Catch ex As WebException
+            Return ex.Message
+        End Try
 
         myStreamReader = New StreamReader(TickerResponse.GetResponseStream())
 
-        ReadString = myStreamReader.ReadToEnd()
-        myStreamReader.Close()
+        Try
+            ReadString = myStreamReader.ReadToEnd()
+        Finally
+            myStreamReader.Close()
+        End Try
 
         'Parse JSON
         SerializeObject = New JavaScriptSerializer()
@@ -92,13 +108,21 @@ Public Class Form1
         Dim JsonResponse As Object
         Dim SerializeObject As JavaScriptSerializer
         Dim TickerRequest As WebRequest = WebRequest.Create(address)
-        Dim TickerResponse As WebResponse = TickerRequest.GetResponse()
+        Dim TickerResponse As WebResponse
+        Try
+            TickerResponse = TickerRequest.GetResponse()
+        Catch ex As WebException
+            Return ex.Message
+        End Try
 
         myStreamReader = New StreamReader(TickerResponse.GetResponseStream())
 
         'Get the data
-        ReadString = myStreamReader.ReadToEnd()
-        myStreamReader.Close()
+        Try
+            ReadString = myStreamReader.ReadToEnd()
+        Finally
+            myStreamReader.Close()
+        End Try
 
         'Turn the JSON into workable data
         SerializeObject = New JavaScriptSerializer()

@@ -89,11 +89,10 @@ Public Class Form1Tests
     End Sub
 
     <Fact>
-    Public Sub ExchangeButtonThrowsOnMissingFieldAndErrorStatus()
+    Public Sub ExchangeButtonThrowsOnMissingFieldAndShowsErrorStatus()
         Assert.Throws(Of KeyNotFoundException)(
             Sub() ClickAgainstReply(Function(MainForm) MainForm.Button3, 200, "{""Last Trade"":""13.45"",""Best Bid"":""13.40""}"))
-        Assert.Throws(Of WebException)(
-            Sub() ClickAgainstReply(Function(MainForm) MainForm.Button4, 404, "{}"))
+        Assert.Contains("(404)", Assert.Single(ClickAgainstReply(Function(MainForm) MainForm.Button4, 404, "{}")))
     End Sub
 
 End Class
