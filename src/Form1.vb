@@ -42,7 +42,7 @@ Public Class Form1
         SerializeObject = New JavaScriptSerializer()
         ' With Object as the target type, a JSON object comes back as a Dictionary keyed by field
         ' name, so a missing field throws KeyNotFoundException.
-        JsonResponse = SerializeObject.Deserialize(ReadString, New Object().GetType())
+        JsonResponse = SerializeObject.Deserialize(ReadString, GetType(Object))
 
         'Assemble string data for display
         BTC_Price_Data = "Data from bitstamp.net " & Environment.NewLine
@@ -86,7 +86,7 @@ Public Class Form1
 
         'Parse JSON
         SerializeObject = New JavaScriptSerializer()
-        JsonResponse = SerializeObject.Deserialize(ReadString, New Object().GetType())
+        JsonResponse = SerializeObject.Deserialize(ReadString, GetType(Object))
 
         'Assemble string data for display
         BTC_Price_Data = "Data from campbx.com" & Environment.NewLine
@@ -126,7 +126,7 @@ Public Class Form1
 
         'Turn the JSON into workable data
         SerializeObject = New JavaScriptSerializer()
-        JsonResponse = SerializeObject.Deserialize(ReadString, New Object().GetType())
+        JsonResponse = SerializeObject.Deserialize(ReadString, GetType(Object))
 
         'Assemble the display string
         BTC_Price_Data = "Data from intersango.com" & Environment.NewLine
